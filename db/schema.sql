@@ -1,0 +1,95 @@
+-- The application database (MariaDB): what the Garromex__Web_* procedures read and write.
+
+CREATE TABLE SubPromotion (
+    SubPromotionID SMALLINT PRIMARY KEY,
+    SubPromotionName VARCHAR(97) NOT NULL,
+    GroupTypeID TINYINT UNSIGNED NOT NULL,
+    Garromex__BrandID TINYINT UNSIGNED NOT NULL,
+    IsSoccer BOOLEAN NOT NULL DEFAULT FALSE,
+    ObsaliaPromotionNumber VARCHAR(5) NOT NULL,
+    POBox SMALLINT NOT NULL,
+    Reward VARCHAR(200) NOT NULL,
+    FirstVehicleYear SMALLINT NOT NULL DEFAULT 0
+);
+
+CREATE TABLE SurveyQuestion (
+    SurveyQuestionID INT PRIMARY KEY,
+    SubPromotionID SMALLINT NOT NULL,
+    SurveyQuestionNumber TINYINT UNSIGNED NOT NULL,
+    SurveyQuestionText VARCHAR(200) NOT NULL,
+    UNIQUE (SubPromotionID, SurveyQuestionNumber)
+);
+
+CREATE TABLE SurveyQuestionData (
+    SurveyQuestionDataID INT PRIMARY KEY,
+    SurveyQuestionID INT NOT NULL,
+    SurveyQuestionData VARCHAR(200) NOT NULL
+);
+
+CREATE TABLE VehicleYear (
+    VehicleYearID TINYINT UNSIGNED PRIMARY KEY,
+    VehicleYear VARCHAR(4) NOT NULL
+);
+
+CREATE TABLE VehicleMake (
+    VehicleMakeID SMALLINT PRIMARY KEY,
+    VehicleMake VARCHAR(50) NOT NULL
+);
+
+-- A model is sold in the years from FirstYearID to LastYearID.
+CREATE TABLE VehicleModel (
+    VehicleModelID SMALLINT PRIMARY KEY,
+    VehicleMakeID SMALLINT NOT NULL,
+    VehicleModel VARCHAR(50) NOT NULL,
+    FirstYearID TINYINT UNSIGNED NOT NULL,
+    LastYearID TINYINT UNSIGNED NOT NULL
+);
+
+-- A claimant: a signed-in user (UserId), or a mail-in claimant known by name, zip and phone.
+CREATE TABLE UniqueIdentifier (
+    UniqueIdentifierID INT AUTO_INCREMENT PRIMARY KEY,
+    UserId VARCHAR(40) NULL UNIQUE,
+    FirstName VARCHAR(50) NOT NULL DEFAULT '',
+    LastName VARCHAR(50) NOT NULL DEFAULT '',
+    PostalCode VARCHAR(10) NOT NULL DEFAULT '',
+    ContactInformation VARCHAR(50) NOT NULL DEFAULT ''
+);
+
+CREATE TABLE Cart (
+    CartID INT AUTO_INCREMENT PRIMARY KEY,
+    UniqueIdentifierID INT NOT NULL,
+    UserId VARCHAR(40) NULL,
+    SubPromotionID SMALLINT NULL,
+    NotificationOptIn BOOLEAN NOT NULL DEFAULT FALSE,
+    DealerState CHAR(2) NOT NULL DEFAULT '',
+    DealerCity VARCHAR(100) NOT NULL DEFAULT '',
+    DealerName VARCHAR(100) NOT NULL DEFAULT '',
+    DealerID INT NOT NULL DEFAULT 0,
+    DealerNameOther VARCHAR(100) NOT NULL DEFAULT '',
+    InvoiceNumber VARCHAR(50) NOT NULL DEFAULT '',
+    PurchaseDate DATE NULL,
+    TireDataID INT NOT NULL DEFAULT 0,
+    TireModelOther VARCHAR(50) NOT NULL DEFAULT '',
+    TireSizeOther VARCHAR(50) NOT NULL DEFAULT '',
+    VehicleYearID TINYINT UNSIGNED NOT NULL DEFAULT 0,
+    VehicleMakeID SMALLINT NOT NULL DEFAULT 0,
+    VehicleModelID SMALLINT NOT NULL DEFAULT 0,
+    BrandID TINYINT UNSIGNED NOT NULL DEFAULT 0,
+    SoccerLeagueID INT NOT NULL DEFAULT 0,
+    SoccerRebateCode VARCHAR(20) NOT NULL DEFAULT '',
+    DocumentSubmitMethodTypeID TINYINT UNSIGNED NOT NULL DEFAULT 0,
+    SupportDocument1 VARCHAR(200) NOT NULL DEFAULT '',
+    SupportDocument2 VARCHAR(200) NOT NULL DEFAULT '',
+    SupportDocument3 VARCHAR(200) NOT NULL DEFAULT '',
+    CreateUser VARCHAR(200) NOT NULL DEFAULT '',
+    CreateDateTime DATETIME NOT NULL DEFAULT CURRENT_TIMESTAMP,
+    SubmissionID INT NULL
+);
+
+CREATE TABLE CartSurvey (
+    CartID INT NOT NULL,
+    SurveyQuestionID INT NOT NULL,
+    SurveyQuestionDataID INT NULL,
+    SurveyQuestionDataOther VARCHAR(200) NOT NULL DEFAULT '',
+    PRIMARY KEY (CartID, SurveyQuestionID)
+);
