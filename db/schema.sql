@@ -93,3 +93,31 @@ CREATE TABLE CartSurvey (
     SurveyQuestionDataOther VARCHAR(200) NOT NULL DEFAULT '',
     PRIMARY KEY (CartID, SurveyQuestionID)
 );
+
+-- Each user's profile values, by user name and by membership ProviderUserKey (UserId).
+CREATE TABLE Profile (
+    UserName VARCHAR(256) NOT NULL,
+    UserId VARCHAR(40) NULL,
+    PropertyName VARCHAR(50) NOT NULL,
+    PropertyValue VARCHAR(1000) NULL,
+    PRIMARY KEY (UserName, PropertyName),
+    KEY (UserId)
+);
+
+-- The EF4 ticket model (MembershipEntities).
+CREATE TABLE AccountActivationTickets (
+    ID INT AUTO_INCREMENT PRIMARY KEY,
+    Username VARCHAR(256) NOT NULL,
+    ApplicationName VARCHAR(256) NOT NULL,
+    Ticket VARCHAR(64) NOT NULL,
+    CreateDateTime DATETIME NOT NULL,
+    ProcessedDateTime DATETIME NULL
+);
+
+CREATE TABLE PasswordResetTickets (
+    ID INT AUTO_INCREMENT PRIMARY KEY,
+    Username VARCHAR(256) NOT NULL,
+    ApplicationName VARCHAR(256) NOT NULL,
+    Ticket VARCHAR(64) NOT NULL,
+    CreateDateTime DATETIME NOT NULL
+);

@@ -8,15 +8,42 @@ Public Module TestRequest
 
     Public Function Begin(Optional ByVal url As String = "http://localhost/default.aspx") As HttpContext
         AppDomain.CurrentDomain.SetData(".appPath", SiteRoot)
+        AppDomain.CurrentDomain.SetData("DataDirectory", Path.Combine(SiteRoot, "App_Data"))
         AppDomain.CurrentDomain.SetData(".appVPath", "/")
         AppDomain.CurrentDomain.SetData(".appId", "MinoLixWeb")
         AppDomain.CurrentDomain.SetData(".:!MonoAspNetHostedApp!:.", "yes")
         AppDomain.CurrentDomain.SetData(".hostingVirtualPath", "/")
         AppDomain.CurrentDomain.SetData(".hostingInstallDir", Path.GetDirectoryName(GetType(Object).Assembly.Location))
+        GetType(HttpContext).Assembly.GetType("System.Web.Compilation.AppCodeCompiler") _
+            .GetField("DefaultAppCodeAssemblyName", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public) _
+            .SetValue(Nothing, GetType(TestRequest).Assembly.GetName().Name)
         Dim uri As New Uri(url)
-        Dim request As New HttpRequest(uri.AbsolutePath.TrimStart("/"c), url, uri.Query.TrimStart("?"c))
-        HttpContext.Current = New HttpContext(request, New HttpResponse(New StringWriter()))
+        HttpContext.Current = New HttpContext(New TestWorkerRequest(uri.AbsolutePath.TrimStart("/"c), uri.Query.TrimStart("?"c)))
         Return HttpContext.Current
     End Function
 
+    ''' <summary>The host's side of a request to the site, with src/ as the application's root.</summary>
+    Private Class TestWorkerRequest
+        Inherits Hosting.SimpleWorkerRequest
+
+        Public Sub New(ByVal page As String, ByVal query As String)
+            MyBase.New("/", SiteRoot, page, query, New StringWriter())
+        End Sub
+
+        Public Overrides Function MapPath(ByVal virtualPath As String) As String
+            Return Path.Combine(SiteRoot, virtualPath.TrimStart("~"c, "/"c).Replace("/"c, Path.DirectorySeparatorChar))
+        End Function
+    End Class
+
 End Module
+
+Namespace Global
+    ''' <summary>
+    ''' The global ProfileCommon that Mono's ASP.NET build generates for the site from
+    ''' &lt;profile inherits="MinoLix.Web.ProfileCommon, MinoLixWeb"&gt;; TestRequest names its
+    ''' assembly as the host's App_Code assembly, where ProfileBase.Create looks for it.
+    ''' </summary>
+    Public Class ProfileCommon
+        Inherits MinoLix.Web.ProfileCommon
+    End Class
+End Namespace

@@ -21,3 +21,22 @@ Public Class MailInTestView
     Public Property ValidateData As Step1ValidationItems Implements IMailInView.ValidateData
     Public Property UserUID As Integer Implements IMailInView.UserUID
 End Class
+
+Public Class MembershipTestView
+    Implements IMembershipView
+
+    Public Property LoginResult As UserLogin Implements IMembershipView.LoginResult
+    Public Property LoginUserInformation As UserInformation Implements IMembershipView.LoginUserInformation
+    Public Property IsExistingUser As Boolean Implements IMembershipView.IsExistingUser
+End Class
+
+Public Class ResetPasswordTestView
+    Implements IResetPasswordView
+
+    Public Property LoginName As String Implements IResetPasswordView.LoginName
+    Public Property Ticket As String Implements IResetPasswordView.Ticket
+    Public Property PasswordResetAnswer As String Implements IResetPasswordView.PasswordResetAnswer
+    Public Property NewPassword As String Implements IResetPasswordView.NewPassword
+    Public Property PasswordResetQuestion As String Implements IResetPasswordView.PasswordResetQuestion
+    Public Property ResetPasswordResult As String Implements IResetPasswordView.ResetPasswordResult
+End Class

@@ -210,7 +210,7 @@ Namespace Models
             End If 'check to see if user is found
 
             ' UserID holds the provider's key for the account, as text.
-            userInfo.UserID = actualMembershipUser.ProviderUserKey.ToString
+            If actualMembershipUser IsNot Nothing Then userInfo.UserID = actualMembershipUser.ProviderUserKey.ToString
 
             Return userInfo
 
