@@ -121,3 +121,102 @@ CREATE TABLE PasswordResetTickets (
     Ticket VARCHAR(64) NOT NULL,
     CreateDateTime DATETIME NOT NULL
 );
+
+-- Claim step 2: dealers, tires, brands and soccer leagues of the promotions.
+CREATE TABLE State (
+    StateCode CHAR(2) PRIMARY KEY,
+    StateName VARCHAR(50) NOT NULL
+);
+
+-- A dealer takes part in its promotion from StartDate to EndDate.
+CREATE TABLE Dealer (
+    DealerID INT PRIMARY KEY,
+    SubPromotionID SMALLINT NOT NULL,
+    DealerName VARCHAR(100) NOT NULL,
+    AddressLine1 VARCHAR(100) NOT NULL,
+    DealerCity VARCHAR(100) NOT NULL,
+    DealerStProv CHAR(2) NOT NULL,
+    DisplayOrder TINYINT UNSIGNED NOT NULL DEFAULT 1,
+    StartDate DATE NOT NULL,
+    EndDate DATE NOT NULL
+);
+
+CREATE TABLE TireData (
+    TireDataID INT PRIMARY KEY,
+    SubPromotionID SMALLINT NOT NULL,
+    VehicleTypeID TINYINT UNSIGNED NOT NULL,
+    Brand VARCHAR(50) NOT NULL,
+    TireModel VARCHAR(50) NOT NULL,
+    TireSize VARCHAR(50) NOT NULL
+);
+
+CREATE TABLE Brand (
+    BrandID TINYINT UNSIGNED PRIMARY KEY,
+    BrandName VARCHAR(50) NOT NULL
+);
+
+CREATE TABLE SoccerLeague (
+    SoccerLeagueID SMALLINT PRIMARY KEY,
+    SubPromotionID SMALLINT NOT NULL,
+    SoccerLeagueName VARCHAR(146) NOT NULL,
+    LeagueStartDate DATE NULL,
+    StartGraceDays INT NOT NULL,
+    LeagueEndDate DATE NULL,
+    EndGraceDays INT NOT NULL,
+    PostmarkDate DATE NOT NULL,
+    CreateDateTime DATETIME NOT NULL,
+    CreateUser VARCHAR(50) NOT NULL
+);
+
+-- Claim step 3: terms and conditions and the ways to send documents.
+CREATE TABLE WebsiteInformation (
+    WebsiteInformationID SMALLINT PRIMARY KEY,
+    SubPromotionID SMALLINT NOT NULL,
+    WebsiteURL VARCHAR(200) NOT NULL,
+    TermsandConditions TEXT NOT NULL
+);
+
+CREATE TABLE DocumentSubmitMethodType (
+    DocumentSubmitMethodTypeID TINYINT UNSIGNED PRIMARY KEY,
+    DocumentSubmitMethodType VARCHAR(50) NOT NULL
+);
+
+-- A submitted claim: from a cart on the site, or a mail-in claim (no cart). SubmitTypeID is the
+-- channel (AppGlobal.SubmissionMethod: 2 web, 6 mobile).
+CREATE TABLE Submission (
+    SubmissionID INT AUTO_INCREMENT PRIMARY KEY,
+    CartID INT NULL,
+    UniqueIdentifierID INT NOT NULL,
+    UserId VARCHAR(40) NULL,
+    SubPromotionID SMALLINT NOT NULL,
+    PurchaseDate DATE NOT NULL,
+    SubmissionDate DATE NOT NULL,
+    Status VARCHAR(50) NOT NULL,
+    SubmitTypeID TINYINT UNSIGNED NOT NULL,
+    OverrideAddress BOOLEAN NOT NULL DEFAULT FALSE,
+    BrandID TINYINT UNSIGNED NOT NULL DEFAULT 0,
+    SoccerLeagueID SMALLINT NOT NULL DEFAULT 0,
+    SoccerRebateCode VARCHAR(20) NOT NULL DEFAULT '',
+    DocumentSubmitMethodTypeID TINYINT UNSIGNED NOT NULL DEFAULT 0,
+    FirstName VARCHAR(50) NOT NULL DEFAULT '',
+    LastName VARCHAR(50) NOT NULL DEFAULT '',
+    Address VARCHAR(101) NOT NULL DEFAULT '',
+    City VARCHAR(50) NOT NULL DEFAULT '',
+    StProv VARCHAR(10) NOT NULL DEFAULT '',
+    PostalCode VARCHAR(10) NOT NULL DEFAULT '',
+    Phone VARCHAR(50) NOT NULL DEFAULT '',
+    Email VARCHAR(200) NOT NULL DEFAULT '',
+    CreateUser VARCHAR(200) NOT NULL DEFAULT ''
+);
+
+-- Banner impressions and clicks.
+CREATE TABLE BannerTracking (
+    BannerTrackingID INT AUTO_INCREMENT PRIMARY KEY,
+    TrackingTypeID SMALLINT NOT NULL,
+    UserID VARCHAR(40) NULL,
+    URL VARCHAR(1000) NULL,
+    ImageName VARCHAR(100) NULL,
+    Impression TINYINT UNSIGNED NOT NULL,
+    Clicked TINYINT UNSIGNED NOT NULL,
+    CreateDateTime DATETIME NOT NULL DEFAULT CURRENT_TIMESTAMP
+);
