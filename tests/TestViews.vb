@@ -86,3 +86,9 @@ Public Class DashboardTestView
     Public Property LoginUserUID As Integer Implements IDashboardView.LoginUserUID
     Public Property RedemptionInformation As List(Of RedemptionInformation) Implements IDashboardView.RedemptionInformation
 End Class
+
+Public Class AddressTestView
+    Implements IAddressValidateView
+
+    Public Property ValidateAddress As List(Of UserInformation) Implements IAddressValidateView.ValidateAddress
+End Class
