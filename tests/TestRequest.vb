@@ -6,7 +6,7 @@ Public Module TestRequest
 
     Public ReadOnly SiteRoot As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "src")) & Path.DirectorySeparatorChar
 
-    Public Function Begin(Optional ByVal url As String = "http://localhost/default.aspx") As HttpContext
+    Public Function Begin(Optional ByVal url As String = "http://localhost/default.aspx", Optional ByVal headers As Dictionary(Of String, String) = Nothing) As HttpContext
         AppDomain.CurrentDomain.SetData(".appPath", SiteRoot)
         AppDomain.CurrentDomain.SetData("DataDirectory", Path.Combine(SiteRoot, "App_Data"))
         AppDomain.CurrentDomain.SetData(".appVPath", "/")
@@ -18,7 +18,7 @@ Public Module TestRequest
             .GetField("DefaultAppCodeAssemblyName", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public) _
             .SetValue(Nothing, GetType(TestRequest).Assembly.GetName().Name)
         Dim uri As New Uri(url)
-        HttpContext.Current = New HttpContext(New TestWorkerRequest(uri.AbsolutePath.TrimStart("/"c), uri.Query.TrimStart("?"c)))
+        HttpContext.Current = New HttpContext(New TestWorkerRequest(uri.AbsolutePath.TrimStart("/"c), uri.Query.TrimStart("?"c), If(headers, New Dictionary(Of String, String))))
         Return HttpContext.Current
     End Function
 
@@ -26,9 +26,18 @@ Public Module TestRequest
     Private Class TestWorkerRequest
         Inherits Hosting.SimpleWorkerRequest
 
-        Public Sub New(ByVal page As String, ByVal query As String)
+        Private ReadOnly headers As Dictionary(Of String, String)
+
+        Public Sub New(ByVal page As String, ByVal query As String, ByVal headers As Dictionary(Of String, String))
             MyBase.New("/", SiteRoot, page, query, New StringWriter())
+            Me.headers = headers
         End Sub
+
+        Public Overrides Function GetKnownRequestHeader(ByVal index As Integer) As String
+            Dim value As String = Nothing
+            headers.TryGetValue(GetKnownRequestHeaderName(index), value)
+            Return value
+        End Function
 
         Public Overrides Function MapPath(ByVal virtualPath As String) As String
             Return Path.Combine(SiteRoot, virtualPath.TrimStart("~"c, "/"c).Replace("/"c, Path.DirectorySeparatorChar))

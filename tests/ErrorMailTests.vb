@@ -1,0 +1,33 @@
+Imports System.Text.RegularExpressions
+
+''' <summary>The error mail that the site's Application_Error sends.</summary>
+Public Class ErrorMailTests
+
+    <Fact>
+    Public Sub ErrorMailListsTraceNewestFirstAndMasksCredentials()
+        TestRequest.Begin("http://localhost/Obsalia/Step1.aspx", New Dictionary(Of String, String) From {
+            {"Cookie", "ASP.NET_SessionId=secret-session"}, {"Authorization", "Basic c2VjcmV0OnBhc3M="}, {"User-Agent", "TraceTest/1.0"}})
+        Dim marker As String = Guid.NewGuid().ToString("N")
+        Diagnostics.CurrentContext.PageName = "Obsalia/Step1.aspx"
+        Diagnostics.CurrentContext.AddTraceInfo("Step1Presenter", "GetPromotions", "groupTypeID=2")
+        Diagnostics.CurrentContext.AddTraceInfo("SubmissionModel", "GetPromotions", "tireBrand=1")
+        Diagnostics.CurrentContext.AddTraceInfo("SubmissionModel", "dal.Garromex__Web_SubPromotion_GetItemsByIDs", marker)
+        Diagnostics.CurrentContext.SendErrorEmail(New InvalidOperationException("The promotion list failed."))
+
+        Dim folder As String = Path.Combine(TestRequest.SiteRoot, "App_Data", "Mail", "new")
+        Dim text As String = Directory.GetFiles(folder).Select(Function(f) File.ReadAllText(f)).Single(Function(t) t.Contains(marker))
+        text = Regex.Replace(Regex.Replace(text, "=\r?\n", ""), "=([0-9A-F]{2})", Function(m) ChrW(Convert.ToInt32(m.Groups(1).Value, 16)))
+        Assert.Contains("Error on page: Obsalia/Step1.aspx", text)
+        Assert.Contains("The promotion list failed.", text)
+        Dim newest As Integer = text.IndexOf(marker)
+        Dim middle As Integer = text.IndexOf("tireBrand=1")
+        Dim oldest As Integer = text.IndexOf("groupTypeID=2")
+        Assert.True(newest < middle AndAlso middle < oldest)
+        Assert.Contains("HTTP_COOKIE: [removed]", text)
+        Assert.Contains("HTTP_AUTHORIZATION: [removed]", text)
+        Assert.Contains("HTTP_USER_AGENT: TraceTest/1.0", text)
+        Assert.DoesNotContain("secret-session", text)
+        Assert.DoesNotContain("c2VjcmV0OnBhc3M=", text)
+    End Sub
+
+End Class
