@@ -63,6 +63,9 @@ Public Class ClaimTests
         Assert.Equal(10, step2.SavedData.PromotionID)
         Assert.Equal({"IL", "Chicago", "Tire Depot", "INV-77", "2026-11-20"},
                      {step2.SavedData.DealerState, step2.SavedData.DealerCity, step2.SavedData.DealerName, step2.SavedData.InvoiceNumber, step2.SavedData.PurchaseDate.ToString("yyyy-MM-dd")})
+        Assert.Equal("Terra AT", step2.SavedData.TireModel)
+        Assert.Equal(1004, step2.SavedData.TireSizeID)
+        Assert.Equal(2, step2.SavedData.BrandID)
         Assert.Equal(2, step2.DealerLocations.Single(Function(d) d.DealerID = 2).DisplayOrder)
         Assert.Equal({"Escape", "F-150"}, Texts(step2.VehicleModels))
         Assert.Null(step2.DealerBrands)

@@ -138,9 +138,8 @@ Namespace Models
       returnValue.DealerNameOther = d.DealerNameOther
       returnValue.InvoiceNumber = d.InvoiceNumber
       returnValue.PurchaseDate = d.PurchaseDate
-      ' Each field is copied exactly as the result names it; the target names do not always match
-      ' the source names.
-      returnValue.TireModel = d.Garromex__BrandID
+      returnValue.TireModel = d.Garromex__TireDataModel
+      returnValue.BrandID = d.Garromex__BrandID
       returnValue.TireSizeID = d.Garromex__TireDataID
       returnValue.TireModelOther = d.TireModelOther
       returnValue.TireSizeOther = d.TireSizeOther
