@@ -14,9 +14,7 @@ Public Class ErrorMailTests
         Diagnostics.CurrentContext.AddTraceInfo("SubmissionModel", "dal.Garromex__Web_SubPromotion_GetItemsByIDs", marker)
         Diagnostics.CurrentContext.SendErrorEmail(New InvalidOperationException("The promotion list failed."))
 
-        Dim folder As String = Path.Combine(TestRequest.SiteRoot, "App_Data", "Mail", "new")
-        Dim text As String = Directory.GetFiles(folder).Select(Function(f) File.ReadAllText(f)).Single(Function(t) t.Contains(marker))
-        text = Regex.Replace(Regex.Replace(text, "=\r?\n", ""), "=([0-9A-F]{2})", Function(m) ChrW(Convert.ToInt32(m.Groups(1).Value, 16)))
+        Dim text As String = TestRequest.Mails(marker).Single()
         Assert.Contains("Error on page: Obsalia/Step1.aspx", text)
         Assert.Contains("The promotion list failed.", text)
         Dim newest As Integer = text.IndexOf(marker)

@@ -118,10 +118,7 @@ Public Class ResetPasswordTests
 
     ''' <summary>The ticket in the reset link of the newest mail to the address.</summary>
     Private Function MailedTicket() As String
-        Dim folder As String = Path.Combine(TestRequest.SiteRoot, "App_Data", "Mail", "new")
-        Dim text As String = Directory.GetFiles(folder).Select(Function(f) File.ReadAllText(f)).Last(Function(t) t.Contains(email))
-        text = Regex.Replace(Regex.Replace(text, "=\r?\n", ""), "=([0-9A-F]{2})", Function(m) ChrW(Convert.ToInt32(m.Groups(1).Value, 16)))
-        Return Regex.Match(text, "http://[^/]+/Obsalia/resetpassword\.aspx\?token=([A-Za-z0-9_-]+)").Groups(1).Value
+        Return Regex.Match(TestRequest.Mails(email).Last(), "http://[^/]+/Obsalia/resetpassword\.aspx\?token=([A-Za-z0-9_-]+)").Groups(1).Value
     End Function
 
     <Fact>

@@ -79,9 +79,7 @@ Public Class PageTests
         Register(New Browser(), email)
         Dim visitor As New Browser()
         visitor.Get("/CydeTec/resetpassword.aspx").Post(New Dictionary(Of String, String) From {{"LoginNameBox", email}, {"Send", "Send"}})
-        Dim folder As String = Path.Combine(TestRequest.SiteRoot, "App_Data", "Mail", "new")
-        Dim mail As String = Directory.GetFiles(folder).Select(Function(f) File.ReadAllText(f)).Last(Function(t) t.Contains(email))
-        mail = Regex.Replace(Regex.Replace(mail, "=\r?\n", ""), "=([0-9A-F]{2})", Function(m) ChrW(Convert.ToInt32(m.Groups(1).Value, 16)))
+        Dim mail As String = TestRequest.Mails(email).Last()
         Dim token As String = Regex.Match(mail, "/CydeTec/resetpassword\.aspx\?token=([\w-]+)").Groups(1).Value
         visitor.Get("/CydeTec/resetpassword.aspx?token=" & token)
         Assert.Contains("First car?", visitor.Html)

@@ -1,3 +1,5 @@
+Imports System.Text.RegularExpressions
+
 ''' <summary>
 ''' Sets HttpContext.Current as a request to the site would have it, with src/ as the application's
 ''' root, so the site's own web.config and files serve the code under test.
@@ -20,6 +22,13 @@ Public Module TestRequest
         Dim uri As New Uri(url)
         HttpContext.Current = New HttpContext(New TestWorkerRequest(uri.AbsolutePath.TrimStart("/"c), uri.Query.TrimStart("?"c), If(headers, New Dictionary(Of String, String))))
         Return HttpContext.Current
+    End Function
+
+    ''' <summary>The site's mails (src/App_Data/Mail/new) that contain the text, quoted-printable decoded.</summary>
+    Public Function Mails(ByVal containing As String) As List(Of String)
+        Return Directory.GetFiles(Path.Combine(SiteRoot, "App_Data", "Mail", "new")).Select(Function(f) File.ReadAllText(f)) _
+            .Where(Function(text) text.Contains(containing)) _
+            .Select(Function(text) Regex.Replace(Regex.Replace(text, "=\r?\n", ""), "=([0-9A-F]{2})", Function(m) ChrW(Convert.ToInt32(m.Groups(1).Value, 16)))).ToList()
     End Function
 
     ''' <summary>The host's side of a request to the site, with src/ as the application's root.</summary>
