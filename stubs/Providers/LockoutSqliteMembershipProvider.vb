@@ -22,7 +22,7 @@ Public Class LockoutSqliteMembershipProvider
 
     Public Overrides Function ValidateUser(ByVal username As String, ByVal password As String) As Boolean
         Dim valid As Boolean = inner.ValidateUser(username, password)
-        Using connection As New SqliteConnection(connectionString.Replace("|DataDirectory|", CStr(AppDomain.CurrentDomain.GetData("DataDirectory")) & IO.Path.DirectorySeparatorChar))
+        Using connection As New SqliteConnection(connectionString)
             connection.Open()
             Dim count As Integer = 0
             Dim windowStart As DateTime = DateTime.MinValue
