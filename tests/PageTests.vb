@@ -62,6 +62,10 @@ Public Class PageTests
     Public Sub RegisterSignInAndSignedInPages()
         Dim email As String = Guid.NewGuid().ToString("N") & "@example.com"
         Assert.EndsWith("/Obsalia/Dashboard.aspx", Register(New Browser(), email).Url)
+        Dim again As Browser = New Browser().Get("/Obsalia/Register.aspx").Post(New Dictionary(Of String, String) From {
+            {"FirstName", "Bob"}, {"EmailAddress", email}, {"Password", "Other#Pass1"}, {"Save", "Save"}})
+        Assert.EndsWith("/Obsalia/Register.aspx", again.Url)
+        Assert.Equal("An account already exists for this e-mail address. Please sign in, or reset your password.", again.Label("Status"))
 
         Dim visitor As New Browser()
         Assert.Contains("/default.aspx?ReturnUrl=", visitor.Get("/Obsalia/Step1.aspx").Url)
@@ -69,6 +73,7 @@ Public Class PageTests
         Assert.Equal("The e-mail address or password is not correct.", visitor.Label("Status"))
         visitor.Post(New Dictionary(Of String, String) From {{"LoginName", email}, {"Password", "Tires!2026"}, {"SignIn", "Sign in"}})
         Assert.EndsWith("/Obsalia/Dashboard.aspx", visitor.Url)
+        Assert.Contains("value=""Ana""", visitor.Get("/Obsalia/Register.aspx").Html)
         Assert.Contains("Obsalia Youth Soccer $50 Rebate", visitor.Get("/Obsalia/Step1.aspx?cart=0").Html)
         Assert.Contains("Find a mail-in claim", visitor.Get("/Obsalia/MailIn.aspx").Html)
     End Sub

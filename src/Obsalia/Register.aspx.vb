@@ -5,8 +5,9 @@ Imports MinoLix.Web.Views
 Namespace Obsalia
 
     ''' <summary>
-    ''' Registration and account details: a new user is created and signed in; a signed-in user sees
-    ''' and saves their details. Both go through MembershipPresenter.
+    ''' Registration and account details: a new user is created and signed in (an e-mail that already
+    ''' has an account is turned away with a message); a signed-in user sees and saves their details.
+    ''' Both go through MembershipPresenter.
     ''' </summary>
     Public Class Register
         Inherits UI.BasePage
@@ -17,6 +18,7 @@ Namespace Obsalia
         Protected Status As Label
 
         Private information As UserInformation
+        Private existingUser As Boolean
 
         Protected Overrides Sub OnInit(ByVal e As EventArgs)
             Diagnostics.CurrentContext.PageName = "Obsalia/Register.aspx"
@@ -44,6 +46,13 @@ Namespace Obsalia
         End Sub
 
         Protected Sub Save_Click(ByVal sender As Object, ByVal e As EventArgs)
+            If Not Request.IsAuthenticated Then
+                Call New MembershipPresenter(Me).IsExistingUser(New UserLogin With {.LoginName = EmailAddress.Text.Trim()})
+                If existingUser Then
+                    Status.Text = "An account already exists for this e-mail address. Please sign in, or reset your password."
+                    Return
+                End If
+            End If
             Call New MembershipPresenter(Me).SaveUserInformation(New UserInformation With {
                 .FirstName = FirstName.Text.Trim(), .LastName = LastName.Text.Trim(), .EmailAddress = EmailAddress.Text.Trim(),
                 .Password = Password.Text, .SecurityQuestion = SecurityQuestion.Text.Trim(), .SecurityQuestionAnswer = SecurityQuestionAnswer.Text.Trim(),
@@ -71,6 +80,7 @@ Namespace Obsalia
 
         Private WriteOnly Property IsExistingUser As Boolean Implements IMembershipView.IsExistingUser
             Set(ByVal value As Boolean)
+                existingUser = value
             End Set
         End Property
 
