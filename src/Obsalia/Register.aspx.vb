@@ -46,14 +46,15 @@ Namespace Obsalia
         End Sub
 
         Protected Sub Save_Click(ByVal sender As Object, ByVal e As EventArgs)
+            Dim presenter As New MembershipPresenter(Me)
             If Not Request.IsAuthenticated Then
-                Call New MembershipPresenter(Me).IsExistingUser(New UserLogin With {.LoginName = EmailAddress.Text.Trim()})
+                presenter.IsExistingUser(New UserLogin With {.LoginName = EmailAddress.Text.Trim()})
                 If existingUser Then
                     Status.Text = "An account already exists for this e-mail address. Please sign in, or reset your password."
                     Return
                 End If
             End If
-            Call New MembershipPresenter(Me).SaveUserInformation(New UserInformation With {
+            presenter.SaveUserInformation(New UserInformation With {
                 .FirstName = FirstName.Text.Trim(), .LastName = LastName.Text.Trim(), .EmailAddress = EmailAddress.Text.Trim(),
                 .Password = Password.Text, .SecurityQuestion = SecurityQuestion.Text.Trim(), .SecurityQuestionAnswer = SecurityQuestionAnswer.Text.Trim(),
                 .Address = Address.Text.Trim(), .ApartmentSuite = ApartmentSuite.Text.Trim(), .City = City.Text.Trim(),
