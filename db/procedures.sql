@@ -46,7 +46,7 @@ BEGIN
 END //
 
 -- The promotion's survey as <SurveyInformation><SurveyQuestionInfo><SurveyQuestion>... with each
--- question's answers in SurveyQuestionDataInfo.
+-- question's answers in SurveyQuestionDataInfo; no row for an unknown promotion.
 CREATE PROCEDURE Garromex__Web_SurveyInformaton_GetInfoBySubPromotionID(IN SubPromotionID INT)
 BEGIN
     SELECT CONCAT('<SurveyInformation><SurveyQuestionInfo>', IFNULL((
@@ -60,7 +60,8 @@ BEGIN
                 FROM SurveyQuestionData d WHERE d.SurveyQuestionID = q.SurveyQuestionID), ''),
             '</SurveyQuestionDataInfo></SurveyQuestion>') ORDER BY q.SurveyQuestionNumber SEPARATOR '')
         FROM SurveyQuestion q WHERE q.SubPromotionID = SubPromotionID), ''),
-        '</SurveyQuestionInfo></SurveyInformation>') AS XMLResult;
+        '</SurveyQuestionInfo></SurveyInformation>') AS XMLResult
+    FROM SubPromotion sp WHERE sp.SubPromotionID = SubPromotionID;
 END //
 
 -- Creates the cart when CartID is 0, else updates it; the answers of SurveyXML

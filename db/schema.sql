@@ -119,7 +119,7 @@ CREATE TABLE PasswordResetTickets (
     Username VARCHAR(256) NOT NULL,
     ApplicationName VARCHAR(256) NOT NULL,
     Ticket VARCHAR(64) NOT NULL,
-    CreateDateTime DATETIME NOT NULL
+    CreateDateTime DATETIME(3) NOT NULL
 );
 
 -- Claim step 2: dealers, tires, brands and soccer leagues of the promotions.

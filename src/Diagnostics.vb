@@ -63,8 +63,9 @@ Public NotInheritable Class Diagnostics
                     sReturnValue &= "Parameters: " & Parameters & Environment.NewLine
                     Return sReturnValue
                 Case "H"
-                    sReturnValue = "<b>Object Name:</b> " & ObjectName & "  <b>Method Name:</b> " & MethodName & "<br />" & Environment.NewLine
-                    sReturnValue &= "<b>Parameters:</b> " & Parameters & "<br />" & Environment.NewLine
+                    ' The names and parameters are HTML-encoded, as parameters carry what users typed.
+                    sReturnValue = "<b>Object Name:</b> " & HttpUtility.HtmlEncode(ObjectName) & "  <b>Method Name:</b> " & HttpUtility.HtmlEncode(MethodName) & "<br />" & Environment.NewLine
+                    sReturnValue &= "<b>Parameters:</b> " & HttpUtility.HtmlEncode(Parameters) & "<br />" & Environment.NewLine
                     Return sReturnValue
                 Case Else
                     ' An unknown format yields a message string instead of throwing, so it can end
@@ -95,7 +96,7 @@ Public NotInheritable Class Diagnostics
             Dim ic As Diagnostics = CType(HttpContext.Current.Items(GetType(Diagnostics)), Diagnostics)
             If ic Is Nothing Then
                 ic = New Diagnostics()
-                HttpContext.Current.Items.Add(GetType(Diagnostics), ic)
+                HttpContext.Current.Items(GetType(Diagnostics)) = ic
             End If
             Return ic
         End Get
@@ -209,8 +210,9 @@ Public NotInheritable Class Diagnostics
         ' Reads the current request, so this also needs a live HttpContext.
         Dim serverVariables As NameValueCollection = HttpContext.Current.Request.ServerVariables
         For index As Integer = 0 To serverVariables.Keys.Count - 1
-            ' Every variable name is listed; only the values of matching ones are masked.
-            bodyString &= serverVariables.Keys(index) & ": " & If(IsSensitiveVariable(serverVariables.Keys(index)), "[removed]", serverVariables(index)) & "<br />" & Environment.NewLine
+            ' Every variable name is listed; only the values of matching ones are masked. Names and
+            ' values come from the request, so both are HTML-encoded.
+            bodyString &= HttpUtility.HtmlEncode(serverVariables.Keys(index)) & ": " & If(IsSensitiveVariable(serverVariables.Keys(index)), "[removed]", HttpUtility.HtmlEncode(serverVariables(index))) & "<br />" & Environment.NewLine
         Next
 
         bodyString &= "<br /><br />Good Luck the Web Development Team" & Environment.NewLine
@@ -219,8 +221,8 @@ Public NotInheritable Class Diagnostics
         ' Sending is synchronous; a mail failure propagates to the caller, which is often itself
         ' an error handler.
         sc.Send(em)
-        em = Nothing
-        sc = Nothing
+        em.Dispose()
+        sc.Dispose()
     End Sub
 
     ' Server variables that carry credentials or session data are kept out of the e-mail.
@@ -239,9 +241,10 @@ Public NotInheritable Class Diagnostics
         Dim info As New StringBuilder()
         ' ex must not be Nothing. Only the first inner exception's message is added; deeper ones
         ' are not listed.
-        info.Append(ex.Message)
+        ' The messages can quote what the request sent, so they are HTML-encoded.
+        info.Append(HttpUtility.HtmlEncode(ex.Message))
         If ex.InnerException IsNot Nothing Then
-            info.Append("<br />InnerException: ").Append(ex.InnerException.Message)
+            info.Append("<br />InnerException: ").Append(HttpUtility.HtmlEncode(ex.InnerException.Message))
         End If
         If ex.Source IsNot Nothing Then
             info.Append("<br />Source: ").Append(ex.Source)

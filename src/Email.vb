@@ -61,9 +61,10 @@ Public Class Email
 
             maildef.IsBodyHtml = True
             Dim replacements As ListDictionary = New ListDictionary()
-            ' The key must match the placeholder text in the template file exactly. Url.Host
-            ' carries no port, so the link always uses the default port for the scheme.
-            replacements.Add("<% resetlink %>", Encoder.HtmlEncode(httpMode + "://" + HttpContext.Current.Request.Url.Host + "/" + urlprefix + "resetpassword.aspx?token=" + ticket))
+            ' The key must match the placeholder text in the template file exactly. The host is the
+            ' site's own (AppSettings WebsiteHost), not the request's Host header, and carries no
+            ' port, so the link always uses the default port for the scheme.
+            replacements.Add("<% resetlink %>", Encoder.HtmlEncode(httpMode + "://" + ConfigurationManager.AppSettings("WebsiteHost") + "/" + urlprefix + "resetpassword.aspx?token=" + ticket))
             ' The bare Control is the owner that resolves the "~/" BodyFileName. Only the body is
             ' used; From, To and Subject come from msg above.
             Dim bodymsg As MailMessage = maildef.CreateMailMessage(user.UserName, replacements, c)
@@ -72,8 +73,8 @@ Public Class Email
             msg.AlternateViews.Add(htmlView)
             sender.Send(msg)
 
-            sender = Nothing
-            msg = Nothing
+            sender.Dispose()
+            msg.Dispose()
 
             Return True
         Catch ex As Exception

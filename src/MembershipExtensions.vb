@@ -68,9 +68,13 @@ Public Class MembershipExtensions
         End If
 
         ' generate the password reset password with the given password reset answer.
-        user.UnlockUser()
-        ' ResetPassword fails on a locked-out account, which is why UnlockUser is called before
-        ' this block.
+        ' ResetPassword fails on a locked-out account, so a lockout from before this ticket was
+        ' issued is lifted; one that wrong answers to this ticket caused stays.
+        Dim issued As DateTime
+        Using entities As New MembershipEntities()
+            issued = (From x In entities.PasswordResetTickets Where x.Ticket = ticket AndAlso x.ApplicationName = Membership.ApplicationName Select x.CreateDateTime).First()
+        End Using
+        If user.IsLockedOut AndAlso user.LastLockoutDate < issued Then user.UnlockUser()
         Dim oldPassword As String = Nothing
         Try
             ' ResetPassword the user's old password
@@ -78,7 +82,7 @@ Public Class MembershipExtensions
         Catch ex As Exception
 
             ' A wrong answer lands here and the ticket is not deleted, so the user can retry until
-            ' it expires.
+            ' it expires or the wrong answers lock the account.
             Return "Please check you entries and try again."
         End Try
 

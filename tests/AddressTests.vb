@@ -40,4 +40,10 @@ Public Class AddressTests
                      view.ValidateAddress.Select(Function(a) a.Address & "|" & a.City & "|" & a.Zip).ToArray())
     End Sub
 
+    <Fact>
+    Public Sub EachAddressInABatchKeepsItsOwnZipForm()
+        presenter.AddressValidate(New List(Of UserInformation) From {Address("100 Main Street", "62701-1801"), Address("233 south wacker drive", "60601"), Address("100 Main Street", "627011801")})
+        Assert.Equal({"62701-1801", "60601", "627011801"}, view.ValidateAddress.Select(Function(a) a.Zip).ToArray())
+    End Sub
+
 End Class

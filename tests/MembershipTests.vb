@@ -53,15 +53,21 @@ Public Class MembershipTests
         Dim saved As UserInformation = view.LoginUserInformation
         Assert.Equal({"Ana", "Núñez", "100 Main Street", "Apt 4", "Peoria", "IL", "62701", "2175550100", email, "First car?", ""},
                      {saved.FirstName, saved.LastName, saved.Address, saved.ApartmentSuite, saved.City, saved.State, saved.Zip, saved.Phone, saved.EmailAddress, saved.SecurityQuestion, saved.SecurityQuestionAnswer})
+
+        ' Saved without that user signed in, the details still go to the account found.
+        TestRequest.Begin("http://localhost/Obsalia/Register.aspx")
+        changed.City = "Chicago"
+        presenter.SaveUserInformation(changed)
+        presenter.GetExistingUserInformation(New UserLogin With {.LoginName = email})
+        Assert.Equal("Chicago", view.LoginUserInformation.City)
     End Sub
 
     <Fact>
-    Public Sub FailedCreationGivesNoUserID()
+    Public Sub FailedCreationGivesItsStatus()
         Dim user As UserInformation = NewUser(Guid.NewGuid().ToString("N") & "@example.com")
         user.Password = ""
-        presenter.SaveUserInformation(user)
-        Assert.Null(view.LoginUserInformation.UserID)
-        Assert.Equal("Ana", view.LoginUserInformation.FirstName)
+        Dim failure = Assert.Throws(Of MembershipCreateUserException)(Sub() presenter.SaveUserInformation(user))
+        Assert.Equal(MembershipCreateStatus.InvalidPassword, failure.StatusCode)
         Assert.Null(Membership.GetUser(user.EmailAddress))
     End Sub
 
@@ -116,9 +122,9 @@ Public Class ResetPasswordTests
         presenter = New ResetPasswordPresenter(view)
     End Sub
 
-    ''' <summary>The ticket in the reset link of the newest mail to the address.</summary>
-    Private Function MailedTicket() As String
-        Return Regex.Match(TestRequest.Mails(email).Last(), "http://[^/]+/Obsalia/resetpassword\.aspx\?token=([A-Za-z0-9_-]+)").Groups(1).Value
+    ''' <summary>The ticket in the reset link of the newest mail to the address (other than except).</summary>
+    Private Function MailedTicket(Optional ByVal except As String = Nothing) As String
+        Return TestRequest.Mails(email).Select(Function(m) Regex.Match(m, "http://[^/]+/Obsalia/resetpassword\.aspx\?token=([A-Za-z0-9_-]+)").Groups(1).Value).Last(Function(t) t <> except)
     End Function
 
     <Fact>
@@ -145,6 +151,27 @@ Public Class ResetPasswordTests
         Assert.True(Membership.ValidateUser(email, "Brand#New1"))
         presenter.ResetPassword()
         Assert.Equal("You must resubmit a new request.", view.ResetPasswordResult)
+    End Sub
+
+    <Fact>
+    Public Sub WrongAnswersLockTheAccountForTheTicket()
+        presenter.SendPasswordResetTicket()
+        view.Ticket = MailedTicket()
+        view.NewPassword = "Brand#New1"
+        view.PasswordResetAnswer = "Corolla"
+        For i As Integer = 1 To Membership.MaxInvalidPasswordAttempts
+            presenter.ResetPassword()
+        Next
+        view.PasswordResetAnswer = "Civic"
+        presenter.ResetPassword()
+        Assert.Equal("Please check you entries and try again.", view.ResetPasswordResult)
+        Assert.True(Membership.GetUser(email).IsLockedOut)
+
+        ' A ticket issued after the lockout lifts it.
+        presenter.SendPasswordResetTicket()
+        view.Ticket = MailedTicket(view.Ticket)
+        presenter.ResetPassword()
+        Assert.Equal("The password was reset successfully.", view.ResetPasswordResult)
     End Sub
 
     <Fact>

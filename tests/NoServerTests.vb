@@ -53,8 +53,10 @@ Public Class NoServerTests
         Dim items = {New GenericListItem With {.Text = "Tire Town", .Value = "Tire Town"},
                      New GenericListItem With {.Text = "Tire Town", .Value = "Tire Town"},
                      New GenericListItem With {.Text = "TIRE TOWN", .Value = "TIRE TOWN"},
-                     New GenericListItem With {.Text = "Tire Town", .Value = "2"}}
-        Assert.Equal(3, items.Distinct().Count())
+                     New GenericListItem With {.Text = "Tire Town", .Value = "2"},
+                     New GenericListItem With {.Text = "Tire Town"},
+                     New GenericListItem With {.Text = "Tire Town"}}
+        Assert.Equal(4, items.Distinct().Count())
     End Sub
 
     <Fact>
@@ -83,6 +85,8 @@ Public Class NoServerTests
         Assert.True(text.IndexOf("Third") < text.IndexOf("Second") AndAlso text.IndexOf("Second") < text.IndexOf("First"))
         Assert.Equal(2, Regex.Matches(text, Environment.NewLine & Environment.NewLine).Count)
         Assert.Contains("Method Name: Third", trace.PeekTraceInfo())
+        Diagnostics.CurrentContext = Nothing
+        Assert.Equal("", Diagnostics.CurrentContext.GetTraceInfo())
     End Sub
 
 End Class

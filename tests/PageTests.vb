@@ -11,6 +11,8 @@ Public Class PageTests
         Private ReadOnly cookies As New CookieContainer()
         Public Url As String
         Public Html As String
+        ''' <summary>The Host header to send, when not the server's own.</summary>
+        Public Host As String
 
         Public Function [Get](ByVal path As String) As Browser
             Return Send(WebRequest.Create("http://127.0.0.1" & path), Nothing)
@@ -30,6 +32,7 @@ Public Class PageTests
 
         Private Function Send(ByVal request As HttpWebRequest, ByVal body As String) As Browser
             request.CookieContainer = cookies
+            If Host IsNot Nothing Then request.Host = Host
             If body IsNot Nothing Then
                 request.Method = "POST"
                 request.ContentType = "application/x-www-form-urlencoded"
@@ -66,6 +69,9 @@ Public Class PageTests
             {"FirstName", "Bob"}, {"EmailAddress", email}, {"Password", "Other#Pass1"}, {"Save", "Save"}})
         Assert.EndsWith("/Obsalia/Register.aspx", again.Url)
         Assert.Equal("An account already exists for this e-mail address. Please sign in, or reset your password.", again.Label("Status"))
+        Dim failed As Browser = New Browser().Get("/Obsalia/Register.aspx").Post(New Dictionary(Of String, String) From {
+            {"FirstName", "Bob"}, {"EmailAddress", Guid.NewGuid().ToString("N") & "@example.com"}, {"Password", ""}, {"Save", "Save"}})
+        Assert.Equal(AppGlobal.GetMembershipCreateStatusMessage(MembershipCreateStatus.InvalidPassword), failed.Label("Status"))
 
         Dim visitor As New Browser()
         Assert.Contains("/default.aspx?ReturnUrl=", visitor.Get("/Obsalia/Step1.aspx").Url)
@@ -82,10 +88,11 @@ Public Class PageTests
     Public Sub ResetLinkFromTheMail()
         Dim email As String = Guid.NewGuid().ToString("N") & "@example.com"
         Register(New Browser(), email)
-        Dim visitor As New Browser()
+        Dim visitor As New Browser() With {.Host = "forged.example"}
         visitor.Get("/CydeTec/resetpassword.aspx").Post(New Dictionary(Of String, String) From {{"LoginNameBox", email}, {"Send", "Send"}})
+        visitor.Host = Nothing
         Dim mail As String = TestRequest.Mails(email).Last()
-        Dim token As String = Regex.Match(mail, "/CydeTec/resetpassword\.aspx\?token=([\w-]+)").Groups(1).Value
+        Dim token As String = Regex.Match(mail, "http://127\.0\.0\.1/CydeTec/resetpassword\.aspx\?token=([\w-]+)").Groups(1).Value
         visitor.Get("/CydeTec/resetpassword.aspx?token=" & token)
         Assert.Contains("First car?", visitor.Html)
         visitor.Post(New Dictionary(Of String, String) From {{"AnswerBox", "Civic"}, {"NewPasswordBox", "Brand#New1"}, {"Reset", "Reset"}})

@@ -38,8 +38,9 @@ Public Class GenericListItem
         ElseIf Me Is other Then
             Return True
         Else
-            ' String.Equals here is ordinal and case-sensitive, so "a" and "A" differ.
-            Return Text.Equals(other.Text) AndAlso Value.Equals(other.Value)
+            ' String.Equals here is ordinal and case-sensitive, so "a" and "A" differ; Nothing
+            ' equals only Nothing.
+            Return String.Equals(Text, other.Text) AndAlso String.Equals(Value, other.Value)
         End If
 
     End Function

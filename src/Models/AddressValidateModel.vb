@@ -21,8 +21,9 @@ Public Class AddressValidateModel
     ''' </summary>
     Public Function ValidateAddress(ByVal addressList As List(Of UserInformation)) As List(Of UserInformation)
         Dim result As New List(Of UserInformation)()
-        Dim hasZip4 As Boolean = False
-        Dim replaceOriginalZip4 As Boolean = False
+        ' One entry for each address in the batch, read back by its position in the reply.
+        Dim hasZip4 As New List(Of Boolean)()
+        Dim replaceOriginalZip4 As New List(Of Boolean)()
         Dim zip4 As String = String.Empty
 
         'verify if the address is legit
@@ -34,17 +35,20 @@ Public Class AddressValidateModel
             For i As Integer = 0 To addressList.Count - 1
                 'extract zip4 if available
                 Dim tempzip As String = addressList(i).Zip
+                zip4 = String.Empty
+                hasZip4.Add(False)
+                replaceOriginalZip4.Add(False)
                 ' "12345-6789" is sent as Zip5 "12345" and Zip4 "6789", and the hyphen is put back
                 ' on output. "123456789" splits the same way but is rejoined without a hyphen.
                 ' Other lengths over 5 are cut to 5 with no Zip4.
                 If tempzip.Length > 5 Then
                     If tempzip.Contains("-") Then
                         zip4 = tempzip.Split("-")(1)
-                        hasZip4 = True
-                        replaceOriginalZip4 = True
+                        hasZip4(i) = True
+                        replaceOriginalZip4(i) = True
                     ElseIf tempzip.Length = 9 Then
                         zip4 = tempzip.Substring(5, 4)
-                        hasZip4 = True
+                        hasZip4(i) = True
                     End If
                     tempzip = tempzip.Substring(0, 5)
                 End If
@@ -123,8 +127,8 @@ Public Class AddressValidateModel
 
                         ' The reply's Zip4 is appended only when the input carried a Zip4. For
                         ' plain 5-digit input it is dropped.
-                        If (hasZip4 AndAlso (AddressElements.ElementAt(i).Element("Zip4") IsNot Nothing)) Then
-                            If replaceOriginalZip4 Then
+                        If (hasZip4.ElementAtOrDefault(i) AndAlso (AddressElements.ElementAt(i).Element("Zip4") IsNot Nothing)) Then
+                            If replaceOriginalZip4(i) Then
                                 a.Zip += "-" + AddressElements.ElementAt(i).Element("Zip4").Value
                             Else
                                 a.Zip += AddressElements.ElementAt(i).Element("Zip4").Value

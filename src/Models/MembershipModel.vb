@@ -75,7 +75,8 @@ Namespace Models
 
         ''' <summary>
         ''' Creates the member if no account exists for the email, otherwise updates the profile.
-        ''' Returns the same object with UserID filled in.
+        ''' Returns the same object with UserID filled in; a failed creation throws a
+        ''' MembershipCreateUserException that carries the status.
         ''' </summary>
         Public Function SaveUserInformation(ByVal userInfo As BusinessObjects.UserInformation) As UserInformation
             Dim fnUser As BusinessObjects.UserInformation
@@ -151,7 +152,8 @@ Namespace Models
             'If validation fails and no user name exists, create user name
             If actualMembershipUser IsNot Nothing Then
                 'Find out if the actual user has logged in yet, if not we need to use it, not the generic call membership create
-                retProfile = DirectCast(HttpContext.Current.Profile, ProfileCommon)
+                ' The found account's profile is loaded by its user name, not taken from the request.
+                retProfile = DirectCast(ProfileBase.Create(actualMembershipUser.UserName, True), ProfileCommon)
                 retProfile.FirstName = userInfo.FirstName
                 retProfile.LastName = userInfo.LastName
                 retProfile.Email = userInfo.EmailAddress
@@ -178,8 +180,8 @@ Namespace Models
                 ' already approved.
                 actualMembershipUser = Membership.CreateUser(userInfo.EmailAddress, userInfo.Password, userInfo.EmailAddress, userInfo.SecurityQuestion, userInfo.SecurityQuestionAnswer, True, membershipStatus)
                 If actualMembershipUser Is Nothing Then
-                    'There was some type of error
-                    Dim statusName As String = membershipStatus.ToString
+                    'There was some type of error: the caller learns it from the exception's StatusCode
+                    Throw New MembershipCreateUserException(membershipStatus)
                 Else
                     'set thread user to this user
                     'For normal sites this does work as for SharePoint sites.

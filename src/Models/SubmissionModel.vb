@@ -135,9 +135,9 @@ Namespace Models
             Dim items As New List(Of BusinessObjects.SurveyQuestion)
             trace = "SubPromotionID=" & promotionID.ToString
             Diagnostics.CurrentContext.AddTraceInfo(Me.GetType.Name, "dal.Garromex__Web_SurveyInformaton_GetInfoBySubPromotionID", trace)
-            Dim xmlDoc As XElement = dataContext.Garromex__Web_SurveyInformaton_GetInfoBySubPromotionID(promotionID).SingleOrDefault.XMLResult
-            ' Without XML, or without a SurveyQuestionInfo element, the empty list created above
-            ' is returned.
+            Dim xmlDoc As XElement = dataContext.Garromex__Web_SurveyInformaton_GetInfoBySubPromotionID(promotionID).Select(Function(r) r.XMLResult).SingleOrDefault
+            ' Without a survey information row, XML or a SurveyQuestionInfo element, the empty
+            ' list created above is returned.
             If Not xmlDoc Is Nothing Then
                 If Not xmlDoc.Element("SurveyQuestionInfo") Is Nothing Then
                     ' Elements returns an empty sequence when there are no SurveyQuestion

@@ -45,6 +45,10 @@ Namespace Obsalia
             End If
         End Sub
 
+        ''' <summary>
+        ''' A signed-in user saves under their own name, as the model writes the profile of the account
+        ''' that the e-mail names; a failed creation shows the reason.
+        ''' </summary>
         Protected Sub Save_Click(ByVal sender As Object, ByVal e As EventArgs)
             Dim presenter As New MembershipPresenter(Me)
             If Not Request.IsAuthenticated Then
@@ -54,11 +58,16 @@ Namespace Obsalia
                     Return
                 End If
             End If
-            presenter.SaveUserInformation(New UserInformation With {
-                .FirstName = FirstName.Text.Trim(), .LastName = LastName.Text.Trim(), .EmailAddress = EmailAddress.Text.Trim(),
-                .Password = Password.Text, .SecurityQuestion = SecurityQuestion.Text.Trim(), .SecurityQuestionAnswer = SecurityQuestionAnswer.Text.Trim(),
-                .Address = Address.Text.Trim(), .ApartmentSuite = ApartmentSuite.Text.Trim(), .City = City.Text.Trim(),
-                .State = State.Text.Trim().ToUpperInvariant(), .Zip = Zip.Text.Trim(), .Phone = Phone.Text.Trim()})
+            Try
+                presenter.SaveUserInformation(New UserInformation With {
+                    .FirstName = FirstName.Text.Trim(), .LastName = LastName.Text.Trim(), .EmailAddress = If(Request.IsAuthenticated, User.Identity.Name, EmailAddress.Text.Trim()),
+                    .Password = Password.Text, .SecurityQuestion = SecurityQuestion.Text.Trim(), .SecurityQuestionAnswer = SecurityQuestionAnswer.Text.Trim(),
+                    .Address = Address.Text.Trim(), .ApartmentSuite = ApartmentSuite.Text.Trim(), .City = City.Text.Trim(),
+                    .State = State.Text.Trim().ToUpperInvariant(), .Zip = Zip.Text.Trim(), .Phone = Phone.Text.Trim()})
+            Catch ex As MembershipCreateUserException
+                Status.Text = AppGlobal.GetMembershipCreateStatusMessage(ex.StatusCode)
+                Return
+            End Try
             If String.IsNullOrEmpty(information.UserID) Then
                 Status.Text = AppGlobal.GetErrorTypeStatusMessage(AppGlobal.ErrorType.CouldNotCreateMembershipUser)
             ElseIf Request.IsAuthenticated Then

@@ -1,8 +1,8 @@
 ' Stand-in for the lockout of the membership provider: Mono's SqliteMembershipProvider never counts
-' a failed password, so no account is ever locked out. This provider hands every call on to Mono's
-' provider on the same store and, when a password fails, counts the failure there and locks the
-' account once MaxInvalidPasswordAttempts failures fall within PasswordAttemptWindow minutes; a
-' valid password clears the count.
+' a failed password or password answer, so no account is ever locked out. This provider hands every
+' call on to Mono's provider on the same store and, when a password (or, in ResetPassword, an
+' answer) fails, counts the failure there and locks the account once MaxInvalidPasswordAttempts
+' failures fall within PasswordAttemptWindow minutes; a valid one clears its count.
 Imports System.Collections.Specialized
 Imports System.Web.Security
 Imports Mono.Data.Sqlite
@@ -22,14 +22,36 @@ Public Class LockoutSqliteMembershipProvider
 
     Public Overrides Function ValidateUser(ByVal username As String, ByVal password As String) As Boolean
         Dim valid As Boolean = inner.ValidateUser(username, password)
+        CountAttempt(username, valid, "FailedPasswordAttempt")
+        Return valid
+    End Function
+
+    ''' <summary>
+    ''' Mono's provider refuses a locked-out user and fails on a wrong answer (with an exception of
+    ''' its own, as it cannot record the failure); this counts that failure, but none of a
+    ''' locked-out user.
+    ''' </summary>
+    Public Overrides Function ResetPassword(ByVal username As String, ByVal answer As String) As String
+        Try
+            Dim password As String = inner.ResetPassword(username, answer)
+            CountAttempt(username, True, "FailedPasswordAnswerAttempt")
+            Return password
+        Catch
+            CountAttempt(username, False, "FailedPasswordAnswerAttempt")
+            Throw
+        End Try
+    End Function
+
+    ''' <summary>Counts one attempt in the columns that kind names ({kind}Count, {kind}WindowStart).</summary>
+    Private Sub CountAttempt(ByVal username As String, ByVal valid As Boolean, ByVal kind As String)
         Using connection As New SqliteConnection(connectionString)
             connection.Open()
             Dim count As Integer = 0
             Dim windowStart As DateTime = DateTime.MinValue
-            Using cmd As New SqliteCommand("SELECT FailedPasswordAttemptCount, FailedPasswordAttemptWindowStart FROM Users WHERE Username = @Username AND ApplicationName = @ApplicationName AND IsLockedOut = 0", connection)
+            Using cmd As New SqliteCommand(String.Format("SELECT {0}Count, {0}WindowStart FROM Users WHERE Username = @Username AND ApplicationName = @ApplicationName AND IsLockedOut = 0", kind), connection)
                 AddKey(cmd, username)
                 Using reader As SqliteDataReader = cmd.ExecuteReader()
-                    If Not reader.Read() Then Return valid
+                    If Not reader.Read() Then Return
                     If Not reader.IsDBNull(0) Then count = reader.GetInt32(0)
                     If Not reader.IsDBNull(1) Then windowStart = reader.GetDateTime(1)
                 End Using
@@ -38,19 +60,19 @@ Public Class LockoutSqliteMembershipProvider
                 AddKey(cmd, username)
                 cmd.Parameters.AddWithValue("@Now", DateTime.Now)
                 If valid Then
-                    cmd.CommandText = "UPDATE Users SET FailedPasswordAttemptCount = 0 WHERE Username = @Username AND ApplicationName = @ApplicationName"
+                    cmd.CommandText = "UPDATE Users SET {0}Count = 0 WHERE Username = @Username AND ApplicationName = @ApplicationName"
                 ElseIf count = 0 OrElse DateTime.Now > windowStart.AddMinutes(PasswordAttemptWindow) Then
-                    cmd.CommandText = "UPDATE Users SET FailedPasswordAttemptCount = 1, FailedPasswordAttemptWindowStart = @Now WHERE Username = @Username AND ApplicationName = @ApplicationName"
+                    cmd.CommandText = "UPDATE Users SET {0}Count = 1, {0}WindowStart = @Now WHERE Username = @Username AND ApplicationName = @ApplicationName"
                 ElseIf count + 1 >= MaxInvalidPasswordAttempts Then
-                    cmd.CommandText = "UPDATE Users SET FailedPasswordAttemptCount = 0, IsLockedOut = 1, LastLockedOutDate = @Now WHERE Username = @Username AND ApplicationName = @ApplicationName"
+                    cmd.CommandText = "UPDATE Users SET {0}Count = 0, IsLockedOut = 1, LastLockedOutDate = @Now WHERE Username = @Username AND ApplicationName = @ApplicationName"
                 Else
-                    cmd.CommandText = "UPDATE Users SET FailedPasswordAttemptCount = FailedPasswordAttemptCount + 1 WHERE Username = @Username AND ApplicationName = @ApplicationName"
+                    cmd.CommandText = "UPDATE Users SET {0}Count = {0}Count + 1 WHERE Username = @Username AND ApplicationName = @ApplicationName"
                 End If
+                cmd.CommandText = String.Format(cmd.CommandText, kind)
                 cmd.ExecuteNonQuery()
             End Using
         End Using
-        Return valid
-    End Function
+    End Sub
 
     Private Sub AddKey(ByVal cmd As SqliteCommand, ByVal username As String)
         cmd.Parameters.AddWithValue("@Username", username)
@@ -173,10 +195,6 @@ Public Class LockoutSqliteMembershipProvider
 
     Public Overrides Function GetUserNameByEmail(ByVal email As String) As String
         Return inner.GetUserNameByEmail(email)
-    End Function
-
-    Public Overrides Function ResetPassword(ByVal username As String, ByVal answer As String) As String
-        Return inner.ResetPassword(username, answer)
     End Function
 
     Public Overrides Function UnlockUser(ByVal userName As String) As Boolean
