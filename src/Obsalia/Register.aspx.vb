@@ -68,9 +68,7 @@ Namespace Obsalia
                 Status.Text = AppGlobal.GetMembershipCreateStatusMessage(ex.StatusCode)
                 Return
             End Try
-            If String.IsNullOrEmpty(information.UserID) Then
-                Status.Text = AppGlobal.GetErrorTypeStatusMessage(AppGlobal.ErrorType.CouldNotCreateMembershipUser)
-            ElseIf Request.IsAuthenticated Then
+            If Request.IsAuthenticated Then
                 Status.Text = "Your details are saved."
             Else
                 Response.Redirect("~/Obsalia/Dashboard.aspx")
