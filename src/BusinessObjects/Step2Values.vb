@@ -1,58 +1,67 @@
+Imports MinoLix.Web.BusinessObjects
+
+Imports MinoLix.Web.Presenters
+Imports MinoLix.Web.Views
+
 Namespace BusinessObjects
 ''' <summary>
-''' Step1Values
+''' Property bag for step 2. Integer IDs default to 0 when not set, and strings default to Nothing.
 ''' </summary>
-''' <remarks></remarks>
-Public Class Step1Values
+Public Class Step2Values
+
+#Region "Variables"
+
+#End Region
+
+#Region "Properties"
+
+    Public Property CartID As Integer
+
+    Public Property IdentifierID As Integer
+
+    Public Property UserID As String
+
+    Public Property PromotionID As Integer
+
+    Public Property DealerState As String
+
+    Public Property DealerCity As String
+
+    Public Property DealerName As String
+
+    Public Property DealerNameOther As String
+
+    Public Property DealerID As Integer
+
+    Public Property InvoiceNumber As String
+
+    Public Property PurchaseDate As DateTime
+
+    Public Property TireModel As String
+
     ''' <summary>
-    ''' 0 means no cart exists yet. Step2Presenter.SaveData creates one when it sees 0.
+    ''' Nullable, unlike the other IDs, so a missing tire size stays Nothing instead of 0.
     ''' </summary>
-    Property CartID As Integer
-    Property IdentifierID As Integer
-    Property UserID As String
-    Property PromotionID As Integer
-    Property OptIn As Boolean
-    ''' <summary>
-    ''' This can be Nothing: Step2Presenter.SaveData builds Step1Values without setting Survey or
-    ''' OptIn.
-    ''' </summary>
-    Property Survey As List(Of SurveyQuestion)
-    Property CreateUser As String
+    Public Property TireSizeID As Nullable(Of Integer)
+
+    Public Property TireModelOther As String
+
+    Public Property TireSizeOther As String
+
+    Public Property VehicleYearID As Integer
+
+    Public Property VehicleMakeID As Integer
+
+    Public Property VehicleModelID As Integer
+
+    Public Property BrandID As Integer
+
+    Public Property SoccerLeagueID As Integer
+
+    Public Property SoccerRebateCode As String
+
+#End Region
+
 End Class
 
-Public Class Step1ValidationItems
-    Property Vaid As Integer
-    Property FirstName As String
-    Property Lastname As String
-End Class
-
-''' <summary>
-''' SubmissionInformation
-''' </summary>
-''' <remarks></remarks>
-Public Class SubmissionInformation
-    ''' <summary>
-    ''' Vehicle and tire details are held as text here, not as the integer IDs used for lookups in
-    ''' Step2Presenter.
-    ''' </summary>
-    Property SubmissionID As Integer
-    Property FirstName As String
-    Property LastName As String
-    Property Address As String
-    Property City As String
-    Property StProv As String
-    Property PostalCode As String
-    Property Phone As String
-    Property Email As String
-    Property VehicleYear As String
-    Property VehicleMake As String
-    Property VehicleModel As String
-    Property TireModel As String
-    Property TireSize As String
-    Property DocumentSubmitMethodType As String
-    Property ObsaliaPromotionNumber As String
-    Property POBox As String
-    Property SoccerLeagueName As String
-    Property SoccerRebateCode As String
-End Class
 End Namespace
