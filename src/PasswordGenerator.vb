@@ -6,7 +6,7 @@ Imports System.Security.Cryptography
 ''' Builds passwords from one listed word followed by a number from 1 to 9999.
 ''' </summary>
 Public Class PasswordGenerator
-    Private Shared _randomWorrd() As String = {"flamy", "flank", "flans", "flaps", "flare", "flash", "flask", "flats", "flaws", _
+    Private Shared _randomWords() As String = {"flamy", "flank", "flans", "flaps", "flare", "flash", "flask", "flats", "flaws", _
                                         "flawy", "flaxy", "flays", "fleam", "fleas", "fleck", "fleer", "flees", "fleet", "flesh", _
                                         "flews", "fleys", "flick", "flics", "flied", "flier", "flies", "fling", "flint", "flips", _
                                         "flirs", "flirt", "flite", "flits", "float", "flock", "flocs", "floes", "flogs", "flong", _
@@ -52,9 +52,9 @@ Public Class PasswordGenerator
         Dim r As Integer = 0
         Dim strRand As String = String.Empty
 
-        ' Picks an index from 0 to 395, so only the first 396 words can be chosen.
-        r = NextRandom(396)
-        strRand = _randomWorrd(r)
+        ' Picks an index anywhere in the word list.
+        r = NextRandom(_randomWords.Length)
+        strRand = _randomWords(r)
         ' Adding 1 moves the range to 1 through 9999. Example: index word "flask" and number 42
         ' give "flask42".
         r = NextRandom(9999) + 1

@@ -21,7 +21,7 @@ Public Class NoServerTests
         Dim view As New Step1TestView()
         Dim presenter As New Step1Presenter(view)
         presenter.ValidatePageData(New Step1ValidationItems With {.FirstName = first, .Lastname = last})
-        Assert.Equal(expected, view.ValidateData.Vaid)
+        Assert.Equal(expected, view.ValidateData.Valid)
     End Sub
 
     <Fact>
@@ -29,7 +29,7 @@ Public Class NoServerTests
         Dim view As New MailInTestView()
         Dim presenter As New MailInPresenter(view)
         presenter.ValidatePageData(New Step1ValidationItems With {.FirstName = "Zoë", .Lastname = "Smith 3rd"})
-        Assert.Equal(-2, view.ValidateData.Vaid)
+        Assert.Equal(-2, view.ValidateData.Valid)
     End Sub
 
     <Fact>

@@ -21,7 +21,7 @@ Public Class Step1Values
 End Class
 
 Public Class Step1ValidationItems
-    Property Vaid As Integer
+    Property Valid As Integer
     Property FirstName As String
     Property Lastname As String
 End Class

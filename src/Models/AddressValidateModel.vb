@@ -75,9 +75,9 @@ Public Class AddressValidateModel
             Dim response As String = String.Empty
             Using client = New WebClient()
                 client.Headers.Add("user-agent", "Mozilla/4.0 (compatible; MSIE 6.0; Windows NT 5.2; .NET CLR 1.0.3705;)")
-                Dim data1 As Byte() = client.UploadValues(New Uri(ConfigurationManager.AppSettings("AddressValidateURL")), data)
-                Using stream__1 = New MemoryStream(data1)
-                    Using reader As StreamReader = New StreamReader(stream__1)
+                Dim reply As Byte() = client.UploadValues(New Uri(ConfigurationManager.AppSettings("AddressValidateURL")), data)
+                Using stream = New MemoryStream(reply)
+                    Using reader As StreamReader = New StreamReader(stream)
                         response = reader.ReadToEnd()
                     End Using
                 End Using

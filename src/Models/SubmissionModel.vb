@@ -156,7 +156,7 @@ Namespace Models
 
         ''' <summary>
         ''' This method does not touch the database; it only checks the name format and sets the
-        ''' Vaid code on the same object it returns.
+        ''' Valid code on the same object it returns.
         ''' </summary>
         Public Function ValidateStep1Data(ByVal data As Step1ValidationItems) As Step1ValidationItems
             'check first name
@@ -165,19 +165,19 @@ Namespace Models
             ' accented Latin letters, space, period, apostrophe and hyphen. An empty string fails
             ' the match. Regex.IsMatch throws ArgumentNullException if the name is Nothing.
             pattern = "^[a-zA-ZàáâäãåèéêëìíîïòóôöõøùúûüÿýñçčšžÀÁÂÄÃÅÈÉÊËÌÍÎÏÒÓÔÖÕØÙÚÛÜŸÝÑßÇŒÆČŠŽ∂ð .'-]+$"
-            ' Result codes in Vaid: 1 means both names match, -1 means the first name fails, -2
+            ' Result codes in Valid: 1 means both names match, -1 means the first name fails, -2
             ' means only the last name fails. The last name is not checked when the first name
             ' fails. For example, "Mary-Ann" plus "O'Neil" gives 1, and "Anne2" as a first name
             ' gives -1.
             If System.Text.RegularExpressions.Regex.IsMatch(data.FirstName, pattern) Then
                 'check last name
                 If System.Text.RegularExpressions.Regex.IsMatch(data.Lastname, pattern) Then
-                    data.Vaid = 1
+                    data.Valid = 1
                 Else
-                    data.Vaid = -2
+                    data.Valid = -2
                 End If
             Else
-                data.Vaid = -1
+                data.Valid = -1
             End If
             Return data
         End Function

@@ -28,9 +28,9 @@ Namespace Obsalia
             Dim presenter As New MailInPresenter(Me)
             Link.Visible = False
             presenter.ValidatePageData(New Step1ValidationItems With {.FirstName = FirstName.Text.Trim(), .Lastname = LastName.Text.Trim()})
-            If validation.Vaid = -1 Then
+            If validation.Valid = -1 Then
                 Status.Text = "Please enter a valid first name."
-            ElseIf validation.Vaid = -2 Then
+            ElseIf validation.Valid = -2 Then
                 Status.Text = "Please enter a valid last name."
             Else
                 presenter.SearchForMailInUser(Zip.Text.Trim(), Phone.Text.Trim(), LastName.Text.Trim())

@@ -102,9 +102,9 @@ Namespace Obsalia
 
         Protected Sub Continue_Click(ByVal sender As Object, ByVal e As EventArgs)
             presenter.ValidatePageData(New Step1ValidationItems With {.FirstName = FirstName.Text.Trim(), .Lastname = LastName.Text.Trim()})
-            If validation.Vaid = -1 Then
+            If validation.Valid = -1 Then
                 Status.Text = "Please enter a valid first name."
-            ElseIf validation.Vaid = -2 Then
+            ElseIf validation.Valid = -2 Then
                 Status.Text = "Please enter a valid last name."
             ElseIf Promotion.SelectedValue = "" Then
                 Status.Text = "Please choose a promotion."

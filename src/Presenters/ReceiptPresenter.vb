@@ -23,9 +23,9 @@ Namespace Presenters
         ''' Only data is traced. The other arguments go straight to SaveSubmission.
         ''' </summary>
         Public Sub GetSubmissionData(ByVal data As Step3Values, ByVal submissionMethod As AppGlobal.SubmissionMethod, ByVal userOverriddenAddress As Boolean, brandID As Integer, soccerLeagueID As Integer, soccerRebateCode As String)
-            Dim computedString As String = String.Empty
-            computedString = computedString & "data=" & data.ToString()
-            Diagnostics.CurrentContext.AddTraceInfo(Me.GetType().Name, "GetSubmissionData", computedString)
+            Dim parms As String = String.Empty
+            parms &= "data=" & data.ToString()
+            Diagnostics.CurrentContext.AddTraceInfo(Me.GetType().Name, "GetSubmissionData", parms)
             ' Each call saves a submission, so calling this twice stores two.
             View.SubmissionInfo = Model.SaveSubmission(data, submissionMethod, userOverriddenAddress, brandID, soccerLeagueID, soccerRebateCode) 'where the submission data is saved 
         End Sub

@@ -19,24 +19,24 @@ Namespace Presenters
         End Sub
 
         Public Sub GetUniqueIdentifierID(ByVal userID As String)
-            Dim computedString As String = String.Empty
-            computedString = computedString & "userID=" & userID
-            Diagnostics.CurrentContext.AddTraceInfo(Me.GetType().Name, "GetUniqueIdentifierID", computedString)
+            Dim parms As String = String.Empty
+            parms &= "userID=" & userID
+            Diagnostics.CurrentContext.AddTraceInfo(Me.GetType().Name, "GetUniqueIdentifierID", parms)
             View.LoginUserUID = Model.GetUniqueIdentifierID(userID)
         End Sub
 
         Public Sub GetPromotions(ByVal groupTypeID As Integer, ByVal tireBrand As Integer)
-            Dim computedString As String = String.Empty
-            computedString = computedString & "groupTypeID=" & groupTypeID.ToString()
-            computedString = computedString & ";tireBrand=" & tireBrand.ToString()
-            Diagnostics.CurrentContext.AddTraceInfo(Me.GetType().Name, "GetPromotions", computedString)
+            Dim parms As String = String.Empty
+            parms &= "groupTypeID=" & groupTypeID.ToString()
+            parms &= ";tireBrand=" & tireBrand.ToString()
+            Diagnostics.CurrentContext.AddTraceInfo(Me.GetType().Name, "GetPromotions", parms)
             View.Promotions = Model.GetPromotions(groupTypeID, tireBrand)
         End Sub
 
         Public Sub GetSurveyConfigurables(ByVal promotionID As Integer)
-            Dim computedString As String = String.Empty
-            computedString = computedString & "promotionID=" & promotionID.ToString()
-            Diagnostics.CurrentContext.AddTraceInfo(Me.GetType().Name, "GetSurveyConfigurables", computedString)
+            Dim parms As String = String.Empty
+            parms &= "promotionID=" & promotionID.ToString()
+            Diagnostics.CurrentContext.AddTraceInfo(Me.GetType().Name, "GetSurveyConfigurables", parms)
             ' Vehicle years are loaded together with the configurables, so the view always has a
             ' year list before any makes or models are requested.
             View.VehicleYears = Model.GetVehicleYears(-1)
@@ -44,26 +44,26 @@ Namespace Presenters
         End Sub
 
         Public Sub GetVehicleMakes(ByVal promotionID As Integer, ByVal yearID As Integer)
-            Dim computedString As String = String.Empty
-            computedString = computedString & "promotionID=" & promotionID.ToString()
-            computedString = computedString & ";yearID=" & yearID.ToString()
-            Diagnostics.CurrentContext.AddTraceInfo(Me.GetType().Name, "GetVehicleMakes", computedString)
+            Dim parms As String = String.Empty
+            parms &= "promotionID=" & promotionID.ToString()
+            parms &= ";yearID=" & yearID.ToString()
+            Diagnostics.CurrentContext.AddTraceInfo(Me.GetType().Name, "GetVehicleMakes", parms)
             View.VehicleMakes = Model.GetVehicleMakes(promotionID, yearID)
         End Sub
 
         Public Sub GetVehicleModels(ByVal promotionID As Integer, ByVal makeID As Integer, ByVal yearID As Integer)
-            Dim computedString As String = String.Empty
-            computedString = computedString & "promotionID=" & promotionID.ToString()
-            computedString = computedString & ";makeID=" & makeID.ToString()
-            computedString = computedString & ";yearID=" & yearID.ToString()
-            Diagnostics.CurrentContext.AddTraceInfo(Me.GetType().Name, "GetVehicleModels", computedString)
+            Dim parms As String = String.Empty
+            parms &= "promotionID=" & promotionID.ToString()
+            parms &= ";makeID=" & makeID.ToString()
+            parms &= ";yearID=" & yearID.ToString()
+            Diagnostics.CurrentContext.AddTraceInfo(Me.GetType().Name, "GetVehicleModels", parms)
             View.VehicleModels = Model.GetVehicleModels(promotionID, makeID, yearID)
         End Sub
 
         Public Sub SaveData(ByVal data As Step1Values)
-            Dim computedString As String = String.Empty
-            computedString = computedString & "data=" & data.ToString()
-            Diagnostics.CurrentContext.AddTraceInfo(Me.GetType().Name, "SaveData", computedString)
+            Dim parms As String = String.Empty
+            parms &= "data=" & data.ToString()
+            Diagnostics.CurrentContext.AddTraceInfo(Me.GetType().Name, "SaveData", parms)
             View.SaveCartID = Model.SaveStep1Data(data)
         End Sub
 
@@ -73,9 +73,9 @@ Namespace Presenters
         ''' the view applies the saved selections.
         ''' </summary>
         Public Sub LoadSavedData(ByVal cartID As Integer)
-            Dim computedString As String = String.Empty
-            computedString = computedString & "cartID=" & cartID.ToString()
-            Diagnostics.CurrentContext.AddTraceInfo(Me.GetType().Name, "LoadSavedData", computedString)
+            Dim parms As String = String.Empty
+            parms &= "cartID=" & cartID.ToString()
+            Diagnostics.CurrentContext.AddTraceInfo(Me.GetType().Name, "LoadSavedData", parms)
             Dim savedData As Step1Values = Model.GetStep1SavedData(cartID)
             GetSurveyConfigurables(savedData.PromotionID)
             Dim appropriateYear As Integer = 0
@@ -102,9 +102,9 @@ Namespace Presenters
         End Sub
 
         Public Sub ValidatePageData(ByVal data As Step1ValidationItems)
-            Dim computedString As String = String.Empty
-            computedString = computedString & "data=" & data.ToString()
-            Diagnostics.CurrentContext.AddTraceInfo(Me.GetType().Name, "ValidatePageData", computedString)
+            Dim parms As String = String.Empty
+            parms &= "data=" & data.ToString()
+            Diagnostics.CurrentContext.AddTraceInfo(Me.GetType().Name, "ValidatePageData", parms)
             View.ValidateData = Model.ValidateStep1Data(data)
         End Sub
 
