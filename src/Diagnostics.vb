@@ -31,7 +31,7 @@ Public NotInheritable Class Diagnostics
             Parameters = String.Empty
         End Sub
 
-#Region " Properites "
+#Region " Properties "
 
         Public Property ObjectName() As String
 
@@ -177,7 +177,7 @@ Public NotInheritable Class Diagnostics
         Dim sc As New SmtpClient()
 
         em.From = New System.Net.Mail.MailAddress("alerts@fulfillment.example", "Obsalia Fulfillment Center Issue")
-        em.[To].Add(New System.Net.Mail.MailAddress("webmaster@fulfillment.example", "Obsalia Fulfillment Center Issue"))
+        em.To.Add(New System.Net.Mail.MailAddress("webmaster@fulfillment.example", "Obsalia Fulfillment Center Issue"))
         em.Subject = "ERROR IN Obsalia Fulfillment Center Website"
         em.IsBodyHtml = True
 

@@ -18,7 +18,7 @@ Imports System.Web
                     ' the file goes out.
                     .Buffer = True
                     .Clear()
-                    .AddHeader("Content-Disposition", "attachment; filename=""" & Path.GetFileName(FilePath) & """") '  'inline' to view in browser
+                    .AddHeader("Content-Disposition", "attachment; filename=""" & FileName & """") '  'inline' to view in browser
                     .ContentType = New ContentType().MIME_Type(Path.GetExtension(FilePath))
                     .WriteFile(FilePath)
                     ' Ends the response, so no code after this call runs for the request.

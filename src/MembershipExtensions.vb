@@ -93,13 +93,13 @@ Public Class MembershipExtensions
         Using entities As New MembershipEntities()
             ' The ticket is deleted only after the password has been changed; if none is found,
             ' nothing else happens.
-            Dim myTickets As PasswordResetTicket = (From x In entities.PasswordResetTickets
+            Dim usedTicket As PasswordResetTicket = (From x In entities.PasswordResetTickets
                                                     Where x.Ticket = ticket AndAlso
                                                     x.ApplicationName = Membership.ApplicationName
                                                     Select x).FirstOrDefault()
 
-            If myTickets IsNot Nothing Then
-                entities.PasswordResetTickets.DeleteObject(myTickets)
+            If usedTicket IsNot Nothing Then
+                entities.PasswordResetTickets.DeleteObject(usedTicket)
                 entities.SaveChanges()
             End If
         End Using
@@ -111,8 +111,7 @@ Public Class MembershipExtensions
         Dim username As String = Nothing
         ' Invalid, expired and unknown-user cases all return an empty string, so the caller cannot
         ' tell them apart.
-        Dim ticketResult As VerifyResetPasswordTicketResult = VerifyResetPasswordTicketResult.Invalid
-        ticketResult = VerifyPasswordResetTicket(ticket, username)
+        Dim ticketResult As VerifyResetPasswordTicketResult = VerifyPasswordResetTicket(ticket, username)
         If ticketResult <> VerifyResetPasswordTicketResult.Valid Then
             Return String.Empty
         End If

@@ -79,11 +79,7 @@ Namespace Models
         ''' MembershipCreateUserException that carries the status.
         ''' </summary>
         Public Function SaveUserInformation(ByVal userInfo As BusinessObjects.UserInformation) As UserInformation
-            Dim fnUser As BusinessObjects.UserInformation
-
-            fnUser = CheckMembership(userInfo)
-
-            Return fnUser
+            Return CheckMembership(userInfo)
 
         End Function
 
@@ -98,7 +94,6 @@ Namespace Models
 
             Diagnostics.CurrentContext.AddTraceInfo(Me.GetType.Name, "GetExistingUserInformation", sTrace)
 
-            Dim iAttempts As Integer = 0
             Dim retProfile As New ProfileCommon
             Dim actualMembershipUser As System.Web.Security.MembershipUser
             Dim returnUser As New UserInformation
@@ -136,7 +131,6 @@ Namespace Models
 
             Diagnostics.CurrentContext.AddTraceInfo(Me.GetType.Name, "CheckMembership", sTrace)
 
-            Dim iAttempts As Integer = 0
             Dim retProfile As New ProfileCommon
             Dim actualMembershipUser As System.Web.Security.MembershipUser
             Dim membershipStatus As MembershipCreateStatus

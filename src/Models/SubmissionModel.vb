@@ -431,10 +431,10 @@ Namespace Models
             trace &= ";SubmissionID=" & data.SubmissionID.ToString
             trace &= ";CreateUser=" & data.CreateUser
             Diagnostics.CurrentContext.AddTraceInfo(Me.GetType.Name, "dal.Garromex__Web_SubmitConsumerClaim", trace)
-            ' A brandID of -1 is sent to the claim procedure as 1. Every other value is passed
-            ' through unchanged.
+            ' A brandID of -1 is sent to the claim procedure as the Obsalia brand. Every other
+            ' value is passed through unchanged.
             If brandID = -1 Then
-                brandID = 1
+                brandID = AppGlobal.TireBrand.Obsalia
             End If
             ' SingleOrDefault returns Nothing when the procedure returns no row, and it throws if
             ' there is more than one.

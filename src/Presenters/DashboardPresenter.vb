@@ -18,7 +18,7 @@ Public Class DashboardPresenter
     Public Sub GetUniqueIdentifierID(ByVal userID As String)
         Dim parms As String = String.Empty
         parms = "userID=" & userID
-        Diagnostics.CurrentContext.AddTraceInfo(Me.[GetType]().Name, "GetUniqueIdentifierID", parms)
+        Diagnostics.CurrentContext.AddTraceInfo(Me.GetType().Name, "GetUniqueIdentifierID", parms)
         View.LoginUserUID = Model.GetUniqueIdentifierID(userID)
     End Sub
 
@@ -26,14 +26,14 @@ Public Class DashboardPresenter
         Dim parms As String = String.Empty
         parms = "userID=" & userID
         parms += ";loginNameUID=" & loginNameUID.ToString()
-        Diagnostics.CurrentContext.AddTraceInfo(Me.[GetType]().Name, "GetRedemptionInformation", parms)
+        Diagnostics.CurrentContext.AddTraceInfo(Me.GetType().Name, "GetRedemptionInformation", parms)
         View.RedemptionInformation = Model.GetRedemptionInformation(userID, loginNameUID)
     End Sub
 
     Public Sub DeleteCartItem(ByVal cartID As Integer)
         Dim parms As String = String.Empty
         parms = "cartID=" & cartID.ToString()
-        Diagnostics.CurrentContext.AddTraceInfo(Me.[GetType]().Name, "DeleteCartItem", parms)
+        Diagnostics.CurrentContext.AddTraceInfo(Me.GetType().Name, "DeleteCartItem", parms)
         ' Nothing is written to the view here, so the page has to reload whatever it shows after
         ' the delete.
         Model.DeleteCartItem(cartID)

@@ -1,5 +1,5 @@
 Imports MinoLix.Web.BusinessObjects
-Imports system.Web
+Imports System.Web
 
 
 Namespace Presenters
@@ -20,7 +20,7 @@ Public Class Step2Presenter
     Public Sub GetUniqueIdentifierID(ByVal userID As String)
         Dim parms As String = String.Empty
         parms = "userID=" & userID
-        Diagnostics.CurrentContext.AddTraceInfo(Me.[GetType]().Name, "GetUniqueIdentifierID", parms)
+        Diagnostics.CurrentContext.AddTraceInfo(Me.GetType().Name, "GetUniqueIdentifierID", parms)
         View.LoginUserUID = Model.GetUniqueIdentifierID(userID)
     End Sub
 
@@ -28,14 +28,14 @@ Public Class Step2Presenter
         Dim parms As String = String.Empty
         parms = "groupTypeID=" & groupTypeID.ToString()
         parms += ";tireBrand=" & tireBrand.ToString()
-        Diagnostics.CurrentContext.AddTraceInfo(Me.[GetType]().Name, "GetPromotions", parms)
+        Diagnostics.CurrentContext.AddTraceInfo(Me.GetType().Name, "GetPromotions", parms)
         View.Promotions = Model.GetPromotions(groupTypeID, tireBrand)
     End Sub
 
     Public Sub GetDealerStates(ByVal promotionID As Integer)
         Dim parms As String = String.Empty
         parms = "promotionID=" & promotionID.ToString()
-        Diagnostics.CurrentContext.AddTraceInfo(Me.[GetType]().Name, "GetDealerStates", parms)
+        Diagnostics.CurrentContext.AddTraceInfo(Me.GetType().Name, "GetDealerStates", parms)
         View.DealerStates = Model.GetDealerStates(promotionID)
     End Sub
 
@@ -43,21 +43,21 @@ Public Class Step2Presenter
         Dim parms As String = String.Empty
         ' values.ToString() throws if values is Nothing, before the model is called.
         parms = "values=" & values.ToString()
-        Diagnostics.CurrentContext.AddTraceInfo(Me.[GetType]().Name, "GetDealerCities", parms)
+        Diagnostics.CurrentContext.AddTraceInfo(Me.GetType().Name, "GetDealerCities", parms)
         View.DealerCities = Model.GetDealerCities(values)
     End Sub
 
     Public Sub GetDealerNames(ByVal values As Step2Values)
         Dim parms As String = String.Empty
         parms = "values=" & values.ToString()
-        Diagnostics.CurrentContext.AddTraceInfo(Me.[GetType]().Name, "GetDealerNames", parms)
+        Diagnostics.CurrentContext.AddTraceInfo(Me.GetType().Name, "GetDealerNames", parms)
         View.DealerNames = Model.GetDealerNames(values)
     End Sub
 
     Public Sub GetDealerLocations(ByVal values As Step2Values)
         Dim parms As String = String.Empty
         parms = "values=" & values.ToString()
-        Diagnostics.CurrentContext.AddTraceInfo(Me.[GetType]().Name, "GetDealerLocations", parms)
+        Diagnostics.CurrentContext.AddTraceInfo(Me.GetType().Name, "GetDealerLocations", parms)
         View.DealerLocations = Model.GetDealerLocations(values)
     End Sub
 
@@ -82,13 +82,13 @@ Public Class Step2Presenter
         Dim parms As String = String.Empty
         ' tireModelOther must not be Nothing, because ToString is called on it.
         parms = "tireModelOther=" & tireModelOther.ToString()
-        Diagnostics.CurrentContext.AddTraceInfo(Me.[GetType]().Name, "GetTireModel", parms)
+        Diagnostics.CurrentContext.AddTraceInfo(Me.GetType().Name, "GetTireModel", parms)
         View.TireModel = tireModelOther.ToString()
     End Sub
     Public Sub GetTireModels(ByVal promotionID As Integer)
         Dim parms As String = String.Empty
         parms = "promotionID=" & promotionID.ToString()
-        Diagnostics.CurrentContext.AddTraceInfo(Me.[GetType]().Name, "GetTireModels", parms)
+        Diagnostics.CurrentContext.AddTraceInfo(Me.GetType().Name, "GetTireModels", parms)
         View.TireModels = Model.GetTireModels(promotionID)
     End Sub
 
@@ -100,7 +100,7 @@ Public Class Step2Presenter
                              ByVal brand As String)
         Dim parms As String = String.Empty
         parms = "promotionID=" & promotionID.ToString()
-        Diagnostics.CurrentContext.AddTraceInfo(Me.[GetType]().Name, "GetTireModels", parms)
+        Diagnostics.CurrentContext.AddTraceInfo(Me.GetType().Name, "GetTireModels", parms)
         View.TireModels = Model.GetTireModels(promotionID, vehicleID, brand)
     End Sub
 
@@ -109,14 +109,14 @@ Public Class Step2Presenter
         Dim parms As String = String.Empty
         parms = "promotionID=" & promotionID.ToString()
         parms += ";tireModel=" & tireModel
-        Diagnostics.CurrentContext.AddTraceInfo(Me.[GetType]().Name, "GetTireSizes", parms)
+        Diagnostics.CurrentContext.AddTraceInfo(Me.GetType().Name, "GetTireSizes", parms)
         View.TireSizes = Model.GetTireSizes(promotionID, tireModel)
     End Sub
 
     Public Sub GetVehicleYears(ByVal promotionID As Integer)
         Dim parms As String = String.Empty
         parms = "promotionID=" & promotionID.ToString()
-        Diagnostics.CurrentContext.AddTraceInfo(Me.[GetType]().Name, "GetVehicleYears", parms)
+        Diagnostics.CurrentContext.AddTraceInfo(Me.GetType().Name, "GetVehicleYears", parms)
         View.VehicleYears = Model.GetVehicleYears(promotionID)
     End Sub
 
@@ -124,7 +124,7 @@ Public Class Step2Presenter
         Dim parms As String = String.Empty
         parms = "promotionID=" & promotionID.ToString()
         parms += ";yearID=" & yearID.ToString()
-        Diagnostics.CurrentContext.AddTraceInfo(Me.[GetType]().Name, "GetVehicleMakes", parms)
+        Diagnostics.CurrentContext.AddTraceInfo(Me.GetType().Name, "GetVehicleMakes", parms)
         View.VehicleMakes = Model.GetVehicleMakes(promotionID, yearID)
     End Sub
 
@@ -133,7 +133,7 @@ Public Class Step2Presenter
         parms = "promotionID=" & promotionID.ToString()
         parms += ";makeID=" & makeID.ToString()
         parms += ";yearID=" & yearID.ToString()
-        Diagnostics.CurrentContext.AddTraceInfo(Me.[GetType]().Name, "GetVehicleModels", parms)
+        Diagnostics.CurrentContext.AddTraceInfo(Me.GetType().Name, "GetVehicleModels", parms)
         View.VehicleModels = Model.GetVehicleModels(promotionID, makeID, yearID)
     End Sub
 
@@ -144,7 +144,7 @@ Public Class Step2Presenter
     Public Sub SaveData(ByVal data As Step2Values)
         Dim parms As String = String.Empty
         parms = "data=" & data.ToString()
-        Diagnostics.CurrentContext.AddTraceInfo(Me.[GetType]().Name, "SaveData", parms)
+        Diagnostics.CurrentContext.AddTraceInfo(Me.GetType().Name, "SaveData", parms)
         If (data.CartID = 0) Then
             Dim stepValue As Step1Values = New Step1Values()
             stepValue.CartID = data.CartID
@@ -168,7 +168,7 @@ Public Class Step2Presenter
         Dim parms As String = String.Empty
         parms = "cartID=" & cartID.ToString()
         parms += ";promotionID=" & promotionID.ToString()
-        Diagnostics.CurrentContext.AddTraceInfo(Me.[GetType]().Name, "LoadSavedData", parms)
+        Diagnostics.CurrentContext.AddTraceInfo(Me.GetType().Name, "LoadSavedData", parms)
 
         ' Used without a Nothing check, so the model must return an object even for a cart with no
         ' step 2 data.
