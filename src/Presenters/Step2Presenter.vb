@@ -72,8 +72,8 @@ Public Class Step2Presenter
         View.DealerBrands = Model.DealerBrands()
     End Sub
 
-    Public Sub GetDealerBrand(ByVal tireModel As Integer)
-        View.DealerBrands = Model.GetTireModels(tireModel)
+    Public Sub GetDealerBrand(ByVal promotionID As Integer)
+        View.DealerBrands = Model.GetTireModels(promotionID)
 
     End Sub
 
@@ -93,15 +93,15 @@ Public Class Step2Presenter
     End Sub
 
     ''' <summary>
-    ''' vehicleID is a Byte, so callers must keep it within 0 to 255. Only promotionID is traced.
+    ''' vehicleTypeID is a Byte, so callers must keep it within 0 to 255. Only promotionID is traced.
     ''' </summary>
     Public Sub GetTireModels(ByVal promotionID As Integer,
-                             ByVal vehicleID As Byte,
+                             ByVal vehicleTypeID As Byte,
                              ByVal brand As String)
         Dim parms As String = String.Empty
         parms = "promotionID=" & promotionID.ToString()
         Diagnostics.CurrentContext.AddTraceInfo(Me.GetType().Name, "GetTireModels", parms)
-        View.TireModels = Model.GetTireModels(promotionID, vehicleID, brand)
+        View.TireModels = Model.GetTireModels(promotionID, vehicleTypeID, brand)
     End Sub
 
     Public Sub GetTireSizes(ByVal promotionID As Integer,
